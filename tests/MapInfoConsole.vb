@@ -1,7 +1,7 @@
 ' Starts the program as the README does, with the MapInfo stand-in beside it, and plays MapInfo's
 ' part: the input lines answer its Evals in order and pick menu items and tools by ID.
 Module MapInfoConsole
-    ReadOnly ProgramFolder As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "bin"))
+    Public ReadOnly ProgramFolder As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "bin"))
 
     ' Runs the program with these input lines (strings, or arrays of them) and returns what it wrote.
     Function Run(ByVal ParamArray Parts() As Object) As String
