@@ -24,4 +24,19 @@ Public Class StartTests
         Assert.DoesNotContain("Alter Menu Bar Add", Output)
         Assert.DoesNotContain("CalcNeighbours", Output)
     End Sub
+
+    <Fact>
+    Sub StartEndsWhenTheFileDialogIsCancelled()
+        Dim Output As String = Run("1", "", "995")
+        Assert.DoesNotContain("Register Table", Output)
+        Assert.DoesNotContain("Alter Menu Bar Add", Output)
+    End Sub
+
+    <Fact>
+    Sub OtherColumnCountsAreNotedAndTheImportGoesOn()
+        Dim Output As String = Run(Start("4"))
+        Assert.Contains("Note ""Error. Check Format of Neighbour Table! Number of Cols should be 3 or 5"" ", Output)
+        Assert.DoesNotContain("Alter Table ExistingNeighbours", Output)
+        Assert.Contains("Alter Menu Bar Add", Output)
+    End Sub
 End Class
