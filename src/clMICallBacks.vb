@@ -50,7 +50,7 @@ Public Class clMICallBacks
         Dim GridParameters As String, Neighbour As Object, Eighbour As Object
         Dim NCount As Integer, N2Count As Integer, ThisNCell As String, FirstCount As Integer
         Dim NewSibValue As String, NewDchValue As String, NewSib11DchValue As String
-        Dim Win As Integer, Count As Integer
+        Dim Win As Integer, Count As Integer, ObjectsDimmed As Boolean
         Try
             'Returns an integer identifying the topmost window.
             Win = CInt(Val(Form1.mi.Eval("FrontWindow()")))
@@ -76,6 +76,7 @@ Public Class clMICallBacks
                 If ObjCount > 0 Then
                     Form1.mi.Do("Dim fddcell As Object")
                     Form1.mi.Do("Dim ncell As Object")
+                    ObjectsDimmed = True
                     For Count = 1 To ObjCount Step 1
                         SourceLayer = Form1.mi.Eval("SearchInfo(" & Count.ToString & ", " & 1.ToString & ")")
                         Sourcecell = Form1.mi.Eval("SearchInfo(" & Count.ToString & ", " & 2.ToString & ")")
@@ -233,9 +234,11 @@ Public Class clMICallBacks
                         End If
                     Next
                     ' These release the MapBasic variables declared before the loop. The catch
-                    ' block does the same, so a failed run leaves no stale declarations.
+                    ' block does the same while they are declared, so a failed run leaves no
+                    ' stale declarations.
                     Form1.mi.do("UnDim fddcell")
                     Form1.mi.do("UnDim ncell")
+                    ObjectsDimmed = False
                     ' Some of these query tables are created only on certain paths (TmpFddCell
                     ' only for 3G to 3G), so each is closed only if it is open.
                     If TableExists("TmpFddCell") Then
@@ -255,13 +258,17 @@ Public Class clMICallBacks
                 End If
             Else
                 Form1.mi.Do("Note(""This tool only works on Map windows."")")
+                Form1.mi.Do("Set ProgressBars On")
                 Exit Sub
             End If
             Form1.mi.Do("Set ProgressBars On")
         Catch ex As Exception
             Form1.mi.Do("Note(""" & MBString(ex.Message) & "  Subroutine DisplayCellNeighbours"")")
-            Form1.mi.do("UnDim fddcell")
-            Form1.mi.do("UnDim ncell")
+            If ObjectsDimmed Then
+                Form1.mi.do("UnDim fddcell")
+                Form1.mi.do("UnDim ncell")
+            End If
+            Form1.mi.Do("Set ProgressBars On")
         End Try
     End Sub
     Sub AddNcell(ByVal CommandInformation As String)
@@ -274,6 +281,7 @@ Public Class clMICallBacks
         Dim ThisCell As String, NeighbourCell As String, SourceCellTableName As String, NcellTableName As String, Var As String
         Dim Win As Integer, NewSib11Value As String, NewDchValue As String
         Dim Ncells() As String, CellTableArray() As String, ThisRNC As String, GCgi As String
+        Dim CellobjDimmed As Boolean
         Try
             Win = CInt(Val(Form1.mi.Eval("FrontWindow()")))
             ' Index 0 is unused, so at most 20 hits under one click fit. A 21st raises an
@@ -439,10 +447,12 @@ Public Class clMICallBacks
                             ' click produces, so the redraw behaves as if the user had clicked
                             ' that cell again.
                             Form1.mi.do("Dim Cellobj As Object")
+                            CellobjDimmed = True
                             Form1.mi.do("Select * From " & UMTSCellTable & " Where " & UMTSCellIdColumn & " = """ & MBString(CurrentSelectedFddCell) & """ Into TmpCell ")
                             Form1.mi.do("Cellobj = Selection.obj")
                             CommandInfo = "MI:" + Form1.mi.Eval("CentroidX(Cellobj)") + "," + Form1.mi.Eval("CentroidY(Cellobj)")
                             Form1.mi.do("UnDim Cellobj")
+                            CellobjDimmed = False
                             If TableExists("TmpCell") Then
                                 Form1.mi.do("Close Table TmpCell")
                             End If
@@ -456,7 +466,7 @@ Public Class clMICallBacks
             End If
         Catch ex As Exception
             Form1.mi.do("Note(""" & MBString(ex.Message) & "  Subroutine ModifyNeighbourRelation"")")
-            Form1.mi.do("UnDim Cellobj")
+            If CellobjDimmed Then Form1.mi.do("UnDim Cellobj")
         End Try
     End Sub
     Sub CountNeighbours(ByVal CommandInfo As String)

@@ -150,8 +150,8 @@ Friend Class Form1
         Dim sNe25RatFileName, sCalcNeighbourTable, sDir, sCrashMapTable As String
         Dim NoOfCol As Integer
         Try
-            ' The result stays True unless the dialog is cancelled or the first column is wrong.
-            ' An exception is reported in a note and also leaves it True.
+            ' The result stays True unless the dialog is cancelled, the first column is wrong or
+            ' an exception is reported in a note.
             OpenNcellFile = True
             sNe25RatFileName = mi.eval("FileOpenDlg (""" & System.Configuration.ConfigurationSettings.AppSettings("DefaultNcellPath") & """, """ & """, ""*.csv"", ""Select a 2G or 3G Neighbour File to Import"")")
             ' The file dialog returns an empty string when cancelled.
@@ -194,6 +194,7 @@ Friend Class Form1
                 If sCrashMapTable <> "Cell_Source" Then
                     mi.do("Close Table ExistingNeighbours")
                     mi.do("Note ""Error. Invalid Neighbour File!"" ")
+                    mi.do("Set ProgressBars On")
                     OpenNcellFile = False
                     Exit Function
                 End If
@@ -235,6 +236,8 @@ Friend Class Form1
             End If
         Catch e As Exception
             mi.do("Note ""The following error occured: " & e.Message & " Subroutine OpenNcellFile""")
+            mi.do("Set ProgressBars On")
+            OpenNcellFile = False
         End Try
     End Function
 
