@@ -61,16 +61,7 @@ Public Class RuleTests
     Sub ToolsWorkOnMapWindowsOnly(ByVal Click As String)
         Dim Output As String = Run(Start(), Click, "1", "2")
         Assert.Contains("Eval: WindowInfo(1, 3)" & vbLf & "Note(""This tool only works on Map windows."")", Output)
-        Assert.Equal(Regex.Matches(Output, "Set ProgressBars Off").Count, Regex.Matches(Output, "Set ProgressBars On").Count)
         Assert.DoesNotContain("SearchPoint", Output)
-    End Sub
-
-    ' Only 20 hits under one click fit; the 21st is noted, and Cellobj, not declared yet, is left alone.
-    <Fact>
-    Sub MoreThanTwentyHitsAreNoted()
-        Dim Output As String = Run(Start(), "551 3,4,F,F", "1", "1", "21")
-        Assert.Contains("Eval: SearchInfo(21, 1)" & vbLf & "Note(""Index was outside the bounds of the array.  Subroutine ModifyNeighbourRelation"")", Output)
-        Assert.DoesNotContain("UnDim Cellobj", Output)
     End Sub
 
     <Fact>

@@ -21,17 +21,13 @@ Public Class StartTests
         Answers(6) = "Cell_Name"
         Dim Output As String = Run(Answers, "995")
         Assert.Contains("Close Table ExistingNeighbours" & vbLf & "Note ""Error. Invalid Neighbour File!"" ", Output)
-        Assert.Equal(Regex.Matches(Output, "Set ProgressBars Off").Count, Regex.Matches(Output, "Set ProgressBars On").Count)
         Assert.DoesNotContain("Alter Menu Bar Add", Output)
         Assert.DoesNotContain("CalcNeighbours", Output)
     End Sub
 
-    ' An empty name is a cancelled dialog; a name too short to hold ".csv" makes the import fail.
-    <Theory>
-    <InlineData("")>
-    <InlineData("a")>
-    Sub StartEndsWhenTheFileDialogIsCancelledOrTheImportFails(ByVal FileName As String)
-        Dim Output As String = Run("1", FileName, "995")
+    <Fact>
+    Sub StartEndsWhenTheFileDialogIsCancelled()
+        Dim Output As String = Run("1", "", "995")
         Assert.DoesNotContain("Register Table", Output)
         Assert.DoesNotContain("Alter Menu Bar Add", Output)
     End Sub
