@@ -6,7 +6,7 @@ Option Explicit On
 ''' on.
 ''' </summary>
 Public Class clMICallBacks
-    Dim myArray() As String, CmdArray() As String
+    Dim CmdArray() As String
     Dim x As String, y As String
     Dim CurrentSelectedFddCell As String, SourceRNC As String, RAT As String
     Dim UMTSCellTable, UMTSCellIdColumn, GSMCellTable, GSMCellIdColumn, RNCIdColumn As String
@@ -43,13 +43,10 @@ Public Class clMICallBacks
         End Try
     End Sub
     Sub DisplayCellNeighbours(ByVal CommandInfo As String)
-        Dim Neighbours As Integer, SourceLayer As String, TargetLayer As String, Sourcecell As String
-        Dim CurrentTargetCell As String, ObjCount As Integer, Pening As String, PSyle As Integer
-        Dim GridInterval As Double, wait6 As Integer, wait10 As Integer, NCell As String, GridUnits As String
-        Dim GridOrigin As Integer, StA As String, SQASourceLayer As String, GridCentroid As String
-        Dim GridParameters As String, Neighbour As Object, Eighbour As Object
+        Dim Neighbours As Integer, SourceLayer As String, Sourcecell As String
+        Dim ObjCount As Integer, NCell As String, StA As String
         Dim NCount As Integer, N2Count As Integer, ThisNCell As String, FirstCount As Integer
-        Dim NewSibValue As String, NewDchValue As String, NewSib11DchValue As String
+        Dim NewSib11DchValue As String
         Dim Win As Integer, Count As Integer, ObjectsDimmed As Boolean
         Try
             'Returns an integer identifying the topmost window.
@@ -278,7 +275,7 @@ Public Class clMICallBacks
         ModifyNeighbourRelation(CommandInformation, "Remove")
     End Sub
     Private Sub ModifyNeighbourRelation(ByVal CommandInfo As String, ByVal Action As String)
-        Dim ThisCell As String, NeighbourCell As String, SourceCellTableName As String, NcellTableName As String, Var As String
+        Dim NeighbourCell As String, SourceCellTableName As String, NcellTableName As String, Var As String
         Dim Win As Integer, NewSib11Value As String, NewDchValue As String
         Dim Ncells() As String, CellTableArray() As String, ThisRNC As String, GCgi As String
         Dim CellobjDimmed As Boolean
@@ -510,7 +507,7 @@ Public Class clMICallBacks
     ''' the loop then never runs.
     ''' </summary>
     Function TableExists(ByVal TableName As String) As Boolean
-        Dim TableCount As Integer, Count As Integer
+        Dim Count As Integer
         'returns true if the table of the same name exists.
         For Count = 1 To CInt(Val(Form1.mi.Eval("NumTables()"))) Step 1
             If Form1.mi.Eval("TableInfo(" & Count.ToString & "," & 1.ToString & ")") = TableName Then
@@ -557,7 +554,7 @@ Public Class clMICallBacks
         End Try
     End Sub
     Sub ShowHelp(ByVal CommandInfo As String)
-        Dim FoundError As Integer, sInfo As String, sFile As String, sParm As String, sDefDir As String
+        Dim FoundError As Integer
         ' SystemInfo(9) is MapInfo's main window handle, passed to ShellExecute as the owner
         ' window of the help file opened from the add-in folder.
         FoundError = CInt(Val(Form1.mi.Eval("SystemInfo(" & 9.ToString & ")")))

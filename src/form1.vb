@@ -147,7 +147,7 @@ Friend Class Form1
     End Sub
     '=====================================================
     Public Shared Function OpenNcellFile() As Boolean
-        Dim sNe25RatFileName, sCalcNeighbourTable, sDir, sCrashMapTable As String
+        Dim sNe25RatFileName, sDir, sCrashMapTable As String
         Dim NoOfCol As Integer
         Try
             ' The result stays True unless the dialog is cancelled, the first column is wrong or
@@ -162,7 +162,6 @@ Friend Class Form1
                 ' Strips the four-character extension, so "C:\Ncell\list.csv" gives
                 ' "C:\Ncell\list", from which "list.tab" and "list New.tab" are built.
                 sDir = Strings.Left(sNe25RatFileName, Len(sNe25RatFileName) - 4)
-                sCalcNeighbourTable = "Sheet1"
                 mi.do("Set ProgressBars Off")
                 ' The CSV is registered as a comma-delimited table with a title row, then
                 ' committed to a separate "New" file so a native copy exists before the
