@@ -478,11 +478,11 @@ Friend Class MenuConst
     Public Const MI_ICON_ARROW_20 As Integer = 66
     Public Const MI_ICON_ARROW_21 As Integer = 67
 
-    ' Constants for Custom Symbols
+    ' Constants for the DrawMode of custom tool buttons
     Public Const DM_CUSTOM_CIRCLE As Integer = 30
     ''' <summary>
-    ''' Custom symbol codes 30 to 36 overlap TableInfo and LayerInfo selector numbers. They mean a
-    ''' symbol only where a symbol code is expected.
+    ''' Draw modes 30 to 36 overlap TableInfo and LayerInfo selector numbers. They mean a draw mode
+    ''' only where a DrawMode clause expects one.
     ''' </summary>
     Public Const DM_CUSTOM_ELLIPSE As Integer = 31
     Public Const DM_CUSTOM_RECT As Integer = 32

@@ -58,14 +58,14 @@ Public Class clMICallBacks
             CmdArray = Split(CommandInfo, ",")
             Form1.mi.Do("Set ProgressBars Off")
             ' WindowInfo(win, 3) is the window type, and 1 means a map window.
-            If Form1.mi.Eval("WindowInfo(" & Win.ToString & ", " & 3.ToString & ")") = 1.ToString Then
+            If Form1.mi.Eval("WindowInfo(" & Win.ToString & ", " & MenuConst.WIN_INFO_TYPE.ToString & ")") = MenuConst.WIN_MAPPER.ToString Then
                 x = CmdArray(0) : y = CmdArray(1)
                 ' Create Line Into Window draws into the cosmetic layer (layer 0), so that layer
                 ' must be editable.
                 Form1.mi.Do("Set Map Layer 0 Editable On")
                 ' Clears the lines and highlights from the previous display, so only the newly
                 ' chosen cell's relations remain.
-                Form1.mi.Do("Delete Object From WindowInfo(FrontWindow(), " & 10.ToString & ")")
+                Form1.mi.Do("Delete Object From WindowInfo(FrontWindow(), " & MenuConst.WIN_INFO_TABLE.ToString & ")")
                 Form1.mi.Do("Delete Object From CosmeticTemp")
                 ' Every object under the click is returned. SearchInfo(n, 1) gives its table and
                 ' SearchInfo(n, 2) its row, and only hits from the UMTS cell table are displayed.
@@ -75,8 +75,8 @@ Public Class clMICallBacks
                     Form1.mi.Do("Dim ncell As Object")
                     ObjectsDimmed = True
                     For Count = 1 To ObjCount Step 1
-                        SourceLayer = Form1.mi.Eval("SearchInfo(" & Count.ToString & ", " & 1.ToString & ")")
-                        Sourcecell = Form1.mi.Eval("SearchInfo(" & Count.ToString & ", " & 2.ToString & ")")
+                        SourceLayer = Form1.mi.Eval("SearchInfo(" & Count.ToString & ", " & MenuConst.SEARCH_INFO_TABLE.ToString & ")")
+                        Sourcecell = Form1.mi.Eval("SearchInfo(" & Count.ToString & ", " & MenuConst.SEARCH_INFO_ROW.ToString & ")")
                         If SourceLayer = UMTSCellTable Then
                             Form1.mi.Do("Fetch rec " & Sourcecell & "From " & SourceLayer)
                             ' Chr$(12) clears the message window before the new cell's summary is
@@ -90,7 +90,7 @@ Public Class clMICallBacks
                             ' Relations marked "Remove" are left out, so pending removals vanish
                             ' from the map and pending adds appear at once.
                             Form1.mi.Do("Select * From ExistingNeighbours Where Cell_Source = """ & MBString(CurrentSelectedFddCell) & """ And Method <> ""Remove"" Into Ncells")
-                            N2Count = CInt(Val(Form1.mi.Eval("SelectionInfo(" & 3.ToString & ")")))
+                            N2Count = CInt(Val(Form1.mi.Eval("SelectionInfo(" & MenuConst.SEL_INFO_NROWS.ToString & ")")))
                             Form1.mi.Do("Print ""Number of Neighbours: " & N2Count.ToString & """")
                             ' The count turns red (16711680 = 255 * 65536, pure red) only above 16
                             ' for 2G or 32 for 3G; exactly 16 or 32 stays black.
@@ -140,7 +140,7 @@ Public Class clMICallBacks
                                     ' it stands out; 2G lines run the full distance because no
                                     ' reciprocal lines are drawn for 2G.
                                     StA = "MakeBrush(14, RGB(255,0,0), RGB(0,255,0))"
-                                    Form1.mi.Do("Alter Object ncell Info " & 3.ToString & ", " & StA)
+                                    Form1.mi.Do("Alter Object ncell Info " & MenuConst.OBJ_INFO_BRUSH.ToString & ", " & StA)
                                     Form1.mi.Do("Insert Into CosmeticTemp (Obj) Values ( ncell )")
                                 Else
                                     ' Each 3G line stops at the midpoint between the two
@@ -169,7 +169,7 @@ Public Class clMICallBacks
                             ' point.
                             If RAT = "3G - 3G" Then
                                 Form1.mi.do("Select * From ExistingNeighbours Where Cell_Target = """ & MBString(CurrentSelectedFddCell) & """ And Method <> ""Remove"" Into Ncells")
-                                Neighbours = CInt(Val(Form1.mi.Eval("SelectionInfo(" & 3.ToString & ")")))
+                                Neighbours = CInt(Val(Form1.mi.Eval("SelectionInfo(" & MenuConst.SEL_INFO_NROWS.ToString & ")")))
                                 Form1.mi.Do("Print ""Number of Reciprocals: " & Neighbours.ToString & """")
                                 ' FirstCount counts only the outgoing sib11AndDch relations
                                 ' gathered in the loop above.
@@ -194,7 +194,7 @@ Public Class clMICallBacks
                                     ' The reciprocal's source cell is highlighted, and its line is
                                     ' drawn blue for sib11AndDch and cyan for dchUsage.
                                     StA = "MakeBrush(14, RGB(255,0,0), RGB(0,255,0))"
-                                    Form1.mi.Do("Alter Object fddcell Info " & 3.ToString & ", " & StA)
+                                    Form1.mi.Do("Alter Object fddcell Info " & MenuConst.OBJ_INFO_BRUSH.ToString & ", " & StA)
                                     Form1.mi.Do("Insert Into CosmeticTemp (Obj) Values ( fddcell )")
                                     If Form1.mi.Eval("Ncells.Method") = "Modify" Then
                                         If Form1.mi.Eval("Ncells.NewSib11OrDchValue") = "sib11AndDch" Then
@@ -287,7 +287,7 @@ Public Class clMICallBacks
             ReDim CellTableArray(20)
             CommandInfo = Right(CommandInfo, Len(CommandInfo) - 3)
             CmdArray = Split(CommandInfo, ",")
-            If Form1.mi.Eval("WindowInfo(" & Win.ToString & ", " & 3.ToString & ")") = 1.ToString Then
+            If Form1.mi.Eval("WindowInfo(" & Win.ToString & ", " & MenuConst.WIN_INFO_TYPE.ToString & ")") = MenuConst.WIN_MAPPER.ToString Then
                 ' The third and fourth fields are "T" or "F" flags. SourceCellTableName holds the
                 ' fourth flag only until the loop reassigns it.
                 x = CmdArray(0) : y = CmdArray(1) : Var = CmdArray(2) : SourceCellTableName = CmdArray(3)
@@ -317,8 +317,8 @@ Public Class clMICallBacks
                     ' All hits are copied first because DisplayCellNeighbours, called later in
                     ' this loop, runs its own SearchPoint and replaces the search results.
                     For ObjInfo = 1 To ObjCount Step 1
-                        CellTableArray(ObjInfo) = Form1.mi.Eval("SearchInfo(" & ObjInfo.ToString & ", " & 1.ToString & ")")
-                        Ncells(ObjInfo) = Form1.mi.Eval("SearchInfo(" & ObjInfo.ToString & ", " & 2.ToString & ")")
+                        CellTableArray(ObjInfo) = Form1.mi.Eval("SearchInfo(" & ObjInfo.ToString & ", " & MenuConst.SEARCH_INFO_TABLE.ToString & ")")
+                        Ncells(ObjInfo) = Form1.mi.Eval("SearchInfo(" & ObjInfo.ToString & ", " & MenuConst.SEARCH_INFO_ROW.ToString & ")")
                     Next
                     For Count = 1 To ObjCount Step 1
                         SourceCellTableName = CellTableArray(Count)
@@ -344,13 +344,13 @@ Public Class clMICallBacks
                                 ' No row yet, so a new row is inserted with Method "Add". Values
                                 ' are positional and must follow the table's column order; the 2G
                                 ' layout puts Method before the CGI.
-                                If Val(Form1.mi.Eval("SelectionInfo(" & 3.ToString & ")")) = 0 Then
+                                If Val(Form1.mi.Eval("SelectionInfo(" & MenuConst.SEL_INFO_NROWS.ToString & ")")) = 0 Then
                                     If RAT = "3G - 3G" Then
                                         Form1.mi.do("Insert Into ExistingNeighbours Values (""" & MBString(CurrentSelectedFddCell) & """, """ & MBString(NeighbourCell) & """,""" & MBString(SourceRNC) & """,""" & MBString(ThisRNC) & """, """ & NewSib11Value & """, """", ""Add"")")
                                     ElseIf RAT = "3G - 2G" Then
                                         Form1.mi.do("Insert Into ExistingNeighbours Values (""" & MBString(CurrentSelectedFddCell) & """, """ & MBString(NeighbourCell) & """,""" & MBString(SourceRNC) & """,""Add"",""" & MBString(GCgi) & """)")
                                     End If
-                                ElseIf Val(Form1.mi.Eval("SelectionInfo(" & 3.ToString & ")")) = 1 Then
+                                ElseIf Val(Form1.mi.Eval("SelectionInfo(" & MenuConst.SEL_INFO_NROWS.ToString & ")")) = 1 Then
                                     ' An unchanged ("") or already added relation needs nothing.
                                     ' Re-adding a pending removal cancels it: the row returns to
                                     ' unchanged if the stored value matches the request, otherwise
@@ -377,7 +377,7 @@ Public Class clMICallBacks
                                 ' marked "Remove", a pending "Add" is deleted outright because it
                                 ' never existed, and a "Modify" becomes "Remove" with its pending
                                 ' value cleared.
-                                If Val(Form1.mi.Eval("SelectionInfo(" & 3.ToString & ")")) = 1 Then
+                                If Val(Form1.mi.Eval("SelectionInfo(" & MenuConst.SEL_INFO_NROWS.ToString & ")")) = 1 Then
                                     If Form1.mi.Eval("RelationExists.Method") = "" Then
                                         Form1.mi.do("Update RelationExists Set Method = ""Remove"" ")
                                         If RAT = "3G - 2G" Then
@@ -400,7 +400,7 @@ Public Class clMICallBacks
                             If RAT = "3G - 3G" Then
                                 Form1.mi.do("Select * From ExistingNeighbours Where Cell_Source = """ & MBString(NeighbourCell) & """ And Cell_Target = """ & MBString(CurrentSelectedFddCell) & """ Into RelationExists")
                                 If Action = "Add" Then
-                                    If Val(Form1.mi.Eval("SelectionInfo(" & 3.ToString & ")")) = 0 Then
+                                    If Val(Form1.mi.Eval("SelectionInfo(" & MenuConst.SEL_INFO_NROWS.ToString & ")")) = 0 Then
                                         Form1.mi.do("Insert Into ExistingNeighbours Values (""" & MBString(NeighbourCell) & """, """ & MBString(CurrentSelectedFddCell) & """,""" & MBString(ThisRNC) & """,""" & MBString(SourceRNC) & """, """ & NewDchValue & """, """", ""Add"")")
                                     Else
                                         If Form1.mi.Eval("RelationExists.Method") = "" Then
@@ -419,7 +419,7 @@ Public Class clMICallBacks
                                         End If
                                     End If
                                 ElseIf Action = "Remove" Then
-                                    If Val(Form1.mi.Eval("SelectionInfo(" & 3.ToString & ")")) = 1 Then
+                                    If Val(Form1.mi.Eval("SelectionInfo(" & MenuConst.SEL_INFO_NROWS.ToString & ")")) = 1 Then
                                         If Form1.mi.Eval("RelationExists.Method") = "" Then
                                             Form1.mi.do("Update RelationExists Set Method = ""Remove"" ")
                                         ElseIf Form1.mi.Eval("RelationExists.Method") = "Add" Then
@@ -510,7 +510,7 @@ Public Class clMICallBacks
         Dim Count As Integer
         'returns true if the table of the same name exists.
         For Count = 1 To CInt(Val(Form1.mi.Eval("NumTables()"))) Step 1
-            If Form1.mi.Eval("TableInfo(" & Count.ToString & "," & 1.ToString & ")") = TableName Then
+            If Form1.mi.Eval("TableInfo(" & Count.ToString & "," & MenuConst.TAB_INFO_NAME.ToString & ")") = TableName Then
                 TableExists = True
                 Exit For
             Else
@@ -547,7 +547,7 @@ Public Class clMICallBacks
                 Exit Sub
             End If
             Form1.mi.do("Export ExportSelection Into """ & Filename & """ Type ASCII Delimiter 44 Titles Overwrite")
-            Changecount = Form1.mi.Eval("SelectionInfo(" & 3.ToString & ")")
+            Changecount = Form1.mi.Eval("SelectionInfo(" & MenuConst.SEL_INFO_NROWS.ToString & ")")
             Form1.mi.do("Note(""" & Changecount & " changes exported."")")
         Catch ex As Exception
             Form1.mi.do("Note(""" & MBString(ex.Message) & "  Subroutine ExportNcellList"")")
@@ -557,7 +557,7 @@ Public Class clMICallBacks
         Dim FoundError As Integer
         ' SystemInfo(9) is MapInfo's main window handle, passed to ShellExecute as the owner
         ' window of the help file opened from the add-in folder.
-        FoundError = CInt(Val(Form1.mi.Eval("SystemInfo(" & 9.ToString & ")")))
+        FoundError = CInt(Val(Form1.mi.Eval("SystemInfo(" & MenuConst.SYS_INFO_MAPINFOWND.ToString & ")")))
         Form1.ShellExecute(FoundError, "open", Application.StartupPath & "\ncells.chm", "", "", 1)
     End Sub
     Sub exitTool(ByVal CommandInfo As String)

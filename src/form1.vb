@@ -38,7 +38,7 @@ Friend Class Form1
                     ' Section for making the callabacks from MapInfo to VB.NET
                     mi.SetCallback(myCallBackObj)
                     ' get the handle to the front window in MapInfo
-                    lViewWindow = Val(mi.Eval("SystemInfo(" & "9" & ")"))
+                    lViewWindow = Val(mi.Eval("SystemInfo(" & MenuConst.SYS_INFO_MAPINFOWND & ")"))
                     SetForegroundWindow(lViewWindow)
                     LinkToMapInfo = True
                 End If
@@ -63,7 +63,7 @@ Friend Class Form1
             'close the files
             If myCallBackObj.TableExists("ExistingNeighbours") Then mi.do("Close Table ExistingNeighbours")
             'and the own window
-            mi.do("Delete Object From WindowInfo(FrontWindow(), " & "10" & ")")
+            mi.do("Delete Object From WindowInfo(FrontWindow(), " & MenuConst.WIN_INFO_TABLE & ")")
             ' restore the menu
             mi.do("Alter ButtonPad ID 3 Remove ID 550")
             mi.do("Alter ButtonPad ID 3 Remove ID 551")
@@ -78,19 +78,19 @@ Friend Class Form1
             mi.do("Alter Menu Bar Remove ""&Neighbour Tool""")
             mi.do("Set Window Message Hide")
             ' This undoes the SysMenuClose Off set in ConfigureMenu.
-            mi.do("Set Window 1011 SysMenuClose On ")
+            mi.do("Set Window " & MenuConst.WIN_MAPINFO & " SysMenuClose On ")
             ' The tool's Exit entry is removed and the host's own entry ID 113 is put back before
             ' command 113 is run below.
             mi.do("Alter Menu ID 1 Remove ID 1139 ")
             sQuery = "Alter Menu ID 1 Add ""(-"" "
             sQuery = sQuery & "Alter Menu ID 1 Add ""Exit"" + Chr$(9) + ""Alt+F4 /W@%115"" "
-            sQuery = sQuery & " ID 113 Calling 113 "
+            sQuery = sQuery & " ID " & MenuConst.M_FILE_EXIT & " Calling " & MenuConst.M_FILE_EXIT & " "
             mi.do(sQuery)
             If myCallBackObj.TableExists("CosmeticTemp") Then mi.do("Drop Table CosmeticTemp")
             If myCallBackObj.TableExists("NeighbourCount") Then mi.do("Drop Table NeighbourCount")
             ' Command 113 only exists again after the menu restore above, so this step must stay
             ' after it.
-            If CloseMapInfo = True Then mi.do("Run Menu Command 113")
+            If CloseMapInfo = True Then mi.do("Run Menu Command " & MenuConst.M_FILE_EXIT)
             ' Clearing mi makes a later LinkToMapInfo call look up the running instance again.
             If IsNothing(mi) = False Then mi = Nothing
             Application.Exit()
@@ -118,28 +118,28 @@ Friend Class Form1
         ' now add further menu entries
         ' special separator button
         sQuery = "Alter ButtonPad ID 3 Add Separator ToolButton Icon 253 ID 550"
-        sQuery = sQuery + "HelpMsg " + Chr(34) + "Show the neighbours of a cell" + "\n" + "Show Neighbours" + Chr(34) + " Cursor " + "138" + " DrawMode " + "34"
+        sQuery = sQuery + "HelpMsg " + Chr(34) + "Show the neighbours of a cell" + "\n" + "Show Neighbours" + Chr(34) + " Cursor " & MenuConst.MI_CURSOR_CROSSHAIR & " DrawMode " & MenuConst.DM_CUSTOM_POINT
         sQuery = sQuery + "Calling OLE ""DisplayCellNeighbours"" Show"
         mi.do(sQuery)
         'activate this button
         mi.do("Run Menu Command ID 550")
         ' set the button for adding neighbours
         sQuery = "Alter ButtonPad ID 3 Add ToolButton Icon 75 ID 551"
-        sQuery = sQuery + "HelpMsg " + Chr(34) + "Add Neighbours" + "\n" + "Add Neighbours" + Chr(34) + " Cursor " + "138" + " DrawMode " + "34"
+        sQuery = sQuery + "HelpMsg " + Chr(34) + "Add Neighbours" + "\n" + "Add Neighbours" + Chr(34) + " Cursor " & MenuConst.MI_CURSOR_CROSSHAIR & " DrawMode " & MenuConst.DM_CUSTOM_POINT
         sQuery = sQuery + "Calling OLE ""AddNcell"" Show"
         mi.do(sQuery)
         ' The add button starts disabled.
         mi.do("Alter Button ID 551 Disable")
         'set the button for removing neighbours
         sQuery = "Alter ButtonPad ID 3 Add ToolButton Icon 76 ID 552"
-        sQuery = sQuery + "HelpMsg " + Chr(34) + "Remove Neighbour Relations" + "\n" + "Remove Neighbours" + Chr(34) + " Cursor " + "138" + " DrawMode " + "34"
+        sQuery = sQuery + "HelpMsg " + Chr(34) + "Remove Neighbour Relations" + "\n" + "Remove Neighbours" + Chr(34) + " Cursor " & MenuConst.MI_CURSOR_CROSSHAIR & " DrawMode " & MenuConst.DM_CUSTOM_POINT
         sQuery = sQuery + "Calling OLE ""RemoveNcell"" Show"
         mi.do(sQuery)
         mi.do("Alter Button ID 552 Disable")
         'close window command
-        mi.do("Set Window 1011 SysMenuClose Off" & vbTab)
+        mi.do("Set Window " & MenuConst.WIN_MAPINFO & " SysMenuClose Off" & vbTab)
         ' Exit
-        mi.do("Alter Menu ID 1 Remove 113 ")
+        mi.do("Alter Menu ID 1 Remove " & MenuConst.M_FILE_EXIT & " ")
         sQuery = "Alter Menu ID 1 Add ""(-"" "
         sQuery = sQuery + "Alter Menu ID 1 Add ""Exit"" + Chr$(9) + ""Alt+F4 /W@%115"" ID 1139"
         sQuery = sQuery + "Calling OLE ""ExitMapInfo"" "
@@ -184,10 +184,10 @@ Friend Class Form1
                 ' The native copy takes the base name "<name>.tab", so later opens use that file
                 ' under the alias ExistingNeighbours.
                 mi.do("Rename Table ExistingNeighbours As """ & sDir & ".tab"" ")
-                mi.do("Close Table " + mi.Eval("TableInfo(0," & "1" & ")"))
+                mi.do("Close Table " + mi.Eval("TableInfo(0," & MenuConst.TAB_INFO_NAME & ")"))
                 ' now that file is generated and open can be processed 
                 mi.do("Open Table """ & sDir & ".tab"" As ExistingNeighbours")
-                sCrashMapTable = mi.Eval("ColumnInfo(ExistingNeighbours,Col1," & "1" & ")")
+                sCrashMapTable = mi.Eval("ColumnInfo(ExistingNeighbours,Col1," & MenuConst.COL_INFO_NAME & ")")
                 ' A file is only accepted if its first column is Cell_Source; otherwise the table
                 ' is closed and the import returns False.
                 If sCrashMapTable <> "Cell_Source" Then
@@ -222,7 +222,7 @@ Friend Class Form1
                 ' The add and remove buttons are disabled again after each new import.
                 mi.do("Alter Button ID 551 Disable")
                 mi.do("Alter Button ID 552 Disable")
-                mi.do("Delete Object From WindowInfo(FrontWindow(), " & "10" & ")")
+                mi.do("Delete Object From WindowInfo(FrontWindow(), " & MenuConst.WIN_INFO_TABLE & ")")
                 'check whether ratname or rat is selected
                 myCallBackObj.WhichRAT()
                 ' Cosmetic Layer should also be a part of this 
