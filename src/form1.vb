@@ -20,7 +20,7 @@ Friend Class Form1
     Public Shared mi
     '
     Public Function LinkToMapInfo() As Boolean
-        Dim lViewWindow As Integer
+        Dim lMapInfoWindow As Integer
         Try
             ' The link is made only once, and later calls reuse the shared object.
             If IsNothing(mi) Then
@@ -37,9 +37,9 @@ Friend Class Form1
                     myCallBackObj = New clMICallBacks
                     ' Section for making the callabacks from MapInfo to VB.NET
                     mi.SetCallback(myCallBackObj)
-                    ' get the handle to the front window in MapInfo
-                    lViewWindow = Val(mi.Eval("SystemInfo(" & MenuConst.SYS_INFO_MAPINFOWND & ")"))
-                    SetForegroundWindow(lViewWindow)
+                    ' get the handle to MapInfo's main window
+                    lMapInfoWindow = Val(mi.Eval("SystemInfo(" & MenuConst.SYS_INFO_MAPINFOWND & ")"))
+                    SetForegroundWindow(lMapInfoWindow)
                     LinkToMapInfo = True
                 End If
             Else
@@ -147,28 +147,28 @@ Friend Class Form1
     End Sub
     '=====================================================
     Public Shared Function OpenNcellFile() As Boolean
-        Dim sNe25RatFileName, sDir, sCrashMapTable As String
+        Dim sNcellFileName, sPathNoExt, sFirstColumnName As String
         Dim NoOfCol As Integer
         Try
             ' The result stays True unless the dialog is cancelled, the first column is wrong or
             ' an exception is reported in a note.
             OpenNcellFile = True
-            sNe25RatFileName = mi.eval("FileOpenDlg (""" & System.Configuration.ConfigurationSettings.AppSettings("DefaultNcellPath") & """, """ & """, ""*.csv"", ""Select a 2G or 3G Neighbour File to Import"")")
+            sNcellFileName = mi.eval("FileOpenDlg (""" & System.Configuration.ConfigurationSettings.AppSettings("DefaultNcellPath") & """, """ & """, ""*.csv"", ""Select a 2G or 3G Neighbour File to Import"")")
             ' The file dialog returns an empty string when cancelled.
-            If sNe25RatFileName = "" Then
+            If sNcellFileName = "" Then
                 OpenNcellFile = False
                 Exit Function
             Else
                 ' Strips the four-character extension, so "C:\Ncell\list.csv" gives
                 ' "C:\Ncell\list", from which "list.tab" and "list New.tab" are built.
-                sDir = Strings.Left(sNe25RatFileName, Len(sNe25RatFileName) - 4)
+                sPathNoExt = Strings.Left(sNcellFileName, Len(sNcellFileName) - 4)
                 mi.do("Set ProgressBars Off")
                 ' The CSV is registered as a comma-delimited table with a title row, then
                 ' committed to a separate "New" file so a native copy exists before the
                 ' registration table is closed.
-                mi.do("Register Table """ & sNe25RatFileName & """  TYPE ASCII Delimiter 44 Titles Into """ & sDir & ".tab""")
-                mi.do("Open Table """ & sDir & ".tab"" As XlTable Interactive")
-                mi.do("Commit Table XlTable As """ & sDir & " New.tab"" ")
+                mi.do("Register Table """ & sNcellFileName & """  TYPE ASCII Delimiter 44 Titles Into """ & sPathNoExt & ".tab""")
+                mi.do("Open Table """ & sPathNoExt & ".tab"" As XlTable Interactive")
+                mi.do("Commit Table XlTable As """ & sPathNoExt & " New.tab"" ")
                 mi.do("Close Table XlTable")
                 ' remove any existing tables
                 If myCallBackObj.TableExists("ExistingNeighbours") Then
@@ -180,17 +180,17 @@ Friend Class Form1
                 ' A count table from an earlier import would no longer match the new neighbours,
                 ' so it is dropped.
                 If myCallBackObj.TableExists("NeighbourCount") Then mi.do("Drop Table NeighbourCount")
-                mi.do("Open Table """ & sDir & " New.TAB"" As ExistingNeighbours")
+                mi.do("Open Table """ & sPathNoExt & " New.TAB"" As ExistingNeighbours")
                 ' The native copy takes the base name "<name>.tab", so later opens use that file
                 ' under the alias ExistingNeighbours.
-                mi.do("Rename Table ExistingNeighbours As """ & sDir & ".tab"" ")
+                mi.do("Rename Table ExistingNeighbours As """ & sPathNoExt & ".tab"" ")
                 mi.do("Close Table " + mi.Eval("TableInfo(0," & MenuConst.TAB_INFO_NAME & ")"))
                 ' now that file is generated and open can be processed 
-                mi.do("Open Table """ & sDir & ".tab"" As ExistingNeighbours")
-                sCrashMapTable = mi.Eval("ColumnInfo(ExistingNeighbours,Col1," & MenuConst.COL_INFO_NAME & ")")
+                mi.do("Open Table """ & sPathNoExt & ".tab"" As ExistingNeighbours")
+                sFirstColumnName = mi.Eval("ColumnInfo(ExistingNeighbours,Col1," & MenuConst.COL_INFO_NAME & ")")
                 ' A file is only accepted if its first column is Cell_Source; otherwise the table
                 ' is closed and the import returns False.
-                If sCrashMapTable <> "Cell_Source" Then
+                If sFirstColumnName <> "Cell_Source" Then
                     mi.do("Close Table ExistingNeighbours")
                     mi.do("Note ""Error. Invalid Neighbour File!"" ")
                     mi.do("Set ProgressBars On")
