@@ -43,8 +43,8 @@ Public Class clMICallBacks
         End Try
     End Sub
     Sub DisplayCellNeighbours(ByVal CommandInfo As String)
-        Dim Neighbours As Integer, SourceLayer As String, Sourcecell As String
-        Dim ObjCount As Integer, NCell As String, StA As String
+        Dim Reciprocals As Integer, SourceLayer As String, SourceRow As String
+        Dim ObjCount As Integer, NCell As String
         Dim NCount As Integer, N2Count As Integer, ThisNCell As String, FirstCount As Integer
         Dim NewSib11DchValue As String
         Dim Win As Integer, Count As Integer, ObjectsDimmed As Boolean
@@ -76,9 +76,9 @@ Public Class clMICallBacks
                     ObjectsDimmed = True
                     For Count = 1 To ObjCount Step 1
                         SourceLayer = Form1.mi.Eval("SearchInfo(" & Count.ToString & ", " & MenuConst.SEARCH_INFO_TABLE.ToString & ")")
-                        Sourcecell = Form1.mi.Eval("SearchInfo(" & Count.ToString & ", " & MenuConst.SEARCH_INFO_ROW.ToString & ")")
+                        SourceRow = Form1.mi.Eval("SearchInfo(" & Count.ToString & ", " & MenuConst.SEARCH_INFO_ROW.ToString & ")")
                         If SourceLayer = UMTSCellTable Then
-                            Form1.mi.Do("Fetch rec " & Sourcecell & "From " & SourceLayer)
+                            Form1.mi.Do("Fetch rec " & SourceRow & "From " & SourceLayer)
                             ' Chr$(12) clears the message window before the new cell's summary is
                             ' printed.
                             Form1.mi.Do("Print Chr$(12)")
@@ -139,8 +139,7 @@ Public Class clMICallBacks
                                     ' The 2G neighbour is restyled and copied into CosmeticTemp so
                                     ' it stands out; 2G lines run the full distance because no
                                     ' reciprocal lines are drawn for 2G.
-                                    StA = "MakeBrush(14, RGB(255,0,0), RGB(0,255,0))"
-                                    Form1.mi.Do("Alter Object ncell Info " & MenuConst.OBJ_INFO_BRUSH.ToString & ", " & StA)
+                                    Form1.mi.Do("Alter Object ncell Info " & MenuConst.OBJ_INFO_BRUSH.ToString & ", MakeBrush(14, RGB(255,0,0), RGB(0,255,0))")
                                     Form1.mi.Do("Insert Into CosmeticTemp (Obj) Values ( ncell )")
                                 Else
                                     ' Each 3G line stops at the midpoint between the two
@@ -169,8 +168,8 @@ Public Class clMICallBacks
                             ' point.
                             If RAT = "3G - 3G" Then
                                 Form1.mi.do("Select * From ExistingNeighbours Where Cell_Target = """ & MBString(CurrentSelectedFddCell) & """ And Method <> ""Remove"" Into Ncells")
-                                Neighbours = CInt(Val(Form1.mi.Eval("SelectionInfo(" & MenuConst.SEL_INFO_NROWS.ToString & ")")))
-                                Form1.mi.Do("Print ""Number of Reciprocals: " & Neighbours.ToString & """")
+                                Reciprocals = CInt(Val(Form1.mi.Eval("SelectionInfo(" & MenuConst.SEL_INFO_NROWS.ToString & ")")))
+                                Form1.mi.Do("Print ""Number of Reciprocals: " & Reciprocals.ToString & """")
                                 ' FirstCount counts only the outgoing sib11AndDch relations
                                 ' gathered in the loop above.
                                 If FirstCount > 16 Then
@@ -179,7 +178,7 @@ Public Class clMICallBacks
                                 Form1.mi.Do("Print ""Number of sib11AndDch Ncells: " & FirstCount.ToString & """")
                                 ' N2Count is reused as the loop counter; its earlier value is not
                                 ' needed any more.
-                                For N2Count = 1 To Neighbours Step 1
+                                For N2Count = 1 To Reciprocals Step 1
                                     Form1.mi.Do("Fetch Rec " & N2Count.ToString & " From Ncells")
                                     ThisNCell = Form1.mi.Eval("Ncells.Cell_Source")
                                     Form1.mi.do("Select * From " & UMTSCellTable & " Where " & UMTSCellIdColumn & " = """ & MBString(ThisNCell) & """ Into TmpFddCell")
@@ -193,8 +192,7 @@ Public Class clMICallBacks
                                     Form1.mi.Do("ncell = NeighbourCell.obj")
                                     ' The reciprocal's source cell is highlighted, and its line is
                                     ' drawn blue for sib11AndDch and cyan for dchUsage.
-                                    StA = "MakeBrush(14, RGB(255,0,0), RGB(0,255,0))"
-                                    Form1.mi.Do("Alter Object fddcell Info " & MenuConst.OBJ_INFO_BRUSH.ToString & ", " & StA)
+                                    Form1.mi.Do("Alter Object fddcell Info " & MenuConst.OBJ_INFO_BRUSH.ToString & ", MakeBrush(14, RGB(255,0,0), RGB(0,255,0))")
                                     Form1.mi.Do("Insert Into CosmeticTemp (Obj) Values ( fddcell )")
                                     If Form1.mi.Eval("Ncells.Method") = "Modify" Then
                                         If Form1.mi.Eval("Ncells.NewSib11OrDchValue") = "sib11AndDch" Then
@@ -275,35 +273,34 @@ Public Class clMICallBacks
         ModifyNeighbourRelation(CommandInformation, "Remove")
     End Sub
     Private Sub ModifyNeighbourRelation(ByVal CommandInfo As String, ByVal Action As String)
-        Dim NeighbourCell As String, SourceCellTableName As String, NcellTableName As String, Var As String
+        Dim NeighbourCell As String, SourceCellTableName As String, NcellRow As String, ShiftKey As String, CtrlKey As String
         Dim Win As Integer, NewSib11Value As String, NewDchValue As String
-        Dim Ncells() As String, CellTableArray() As String, ThisRNC As String, GCgi As String
+        Dim NcellRows() As String, CellTableArray() As String, ThisRNC As String, GCgi As String
         Dim CellobjDimmed As Boolean
         Try
             Win = CInt(Val(Form1.mi.Eval("FrontWindow()")))
             ' Index 0 is unused, so at most 20 hits under one click fit. A 21st raises an
             ' exception that the catch block reports.
-            ReDim Ncells(20)
+            ReDim NcellRows(20)
             ReDim CellTableArray(20)
             CommandInfo = Right(CommandInfo, Len(CommandInfo) - 3)
             CmdArray = Split(CommandInfo, ",")
             If Form1.mi.Eval("WindowInfo(" & Win.ToString & ", " & MenuConst.WIN_INFO_TYPE.ToString & ")") = MenuConst.WIN_MAPPER.ToString Then
-                ' The third and fourth fields are "T" or "F" flags. SourceCellTableName holds the
-                ' fourth flag only until the loop reassigns it.
-                x = CmdArray(0) : y = CmdArray(1) : Var = CmdArray(2) : SourceCellTableName = CmdArray(3)
+                ' The third and fourth fields are the "T" or "F" flags of the Shift and Ctrl keys.
+                x = CmdArray(0) : y = CmdArray(1) : ShiftKey = CmdArray(2) : CtrlKey = CmdArray(3)
                 ' The fourth flag sets the value for the chosen-to-neighbour relation (T gives
                 ' dchUsage, F gives sib11AndDch). The third flag does the same for the reverse
                 ' relation.
-                If SourceCellTableName = "T" And Var = "T" Then
+                If CtrlKey = "T" And ShiftKey = "T" Then
                     NewSib11Value = "dchUsage"
                     NewDchValue = "dchUsage"
-                ElseIf SourceCellTableName = "T" And Var = "F" Then
+                ElseIf CtrlKey = "T" And ShiftKey = "F" Then
                     NewSib11Value = "dchUsage"
                     NewDchValue = "sib11AndDch"
-                ElseIf SourceCellTableName = "F" And Var = "T" Then
+                ElseIf CtrlKey = "F" And ShiftKey = "T" Then
                     NewSib11Value = "sib11AndDch"
                     NewDchValue = "dchUsage"
-                ElseIf SourceCellTableName = "F" And Var = "F" Then
+                ElseIf CtrlKey = "F" And ShiftKey = "F" Then
                     NewSib11Value = "sib11AndDch"
                     NewDchValue = "sib11AndDch"
                 Else
@@ -318,15 +315,15 @@ Public Class clMICallBacks
                     ' this loop, runs its own SearchPoint and replaces the search results.
                     For ObjInfo = 1 To ObjCount Step 1
                         CellTableArray(ObjInfo) = Form1.mi.Eval("SearchInfo(" & ObjInfo.ToString & ", " & MenuConst.SEARCH_INFO_TABLE.ToString & ")")
-                        Ncells(ObjInfo) = Form1.mi.Eval("SearchInfo(" & ObjInfo.ToString & ", " & MenuConst.SEARCH_INFO_ROW.ToString & ")")
+                        NcellRows(ObjInfo) = Form1.mi.Eval("SearchInfo(" & ObjInfo.ToString & ", " & MenuConst.SEARCH_INFO_ROW.ToString & ")")
                     Next
                     For Count = 1 To ObjCount Step 1
                         SourceCellTableName = CellTableArray(Count)
-                        NcellTableName = Ncells(Count)
+                        NcellRow = NcellRows(Count)
                         ' Only cells from the table that matches the current link type are acted
                         ' on; other layers under the click are ignored.
                         If (SourceCellTableName = UMTSCellTable And RAT = "3G - 3G") Or (SourceCellTableName = GSMCellTable And RAT = "3G - 2G") Then
-                            Form1.mi.do("Fetch rec " & NcellTableName & "From " & SourceCellTableName)
+                            Form1.mi.do("Fetch rec " & NcellRow & "From " & SourceCellTableName)
                             If RAT = "3G - 3G" Then
                                 NeighbourCell = Form1.mi.Eval(SourceCellTableName & "." & UMTSCellIdColumn)
                                 ThisRNC = Form1.mi.Eval(SourceCellTableName & "." & RNCIdColumn)
@@ -554,11 +551,11 @@ Public Class clMICallBacks
         End Try
     End Sub
     Sub ShowHelp(ByVal CommandInfo As String)
-        Dim FoundError As Integer
+        Dim MapInfoWindow As Integer
         ' SystemInfo(9) is MapInfo's main window handle, passed to ShellExecute as the owner
         ' window of the help file opened from the add-in folder.
-        FoundError = CInt(Val(Form1.mi.Eval("SystemInfo(" & MenuConst.SYS_INFO_MAPINFOWND.ToString & ")")))
-        Form1.ShellExecute(FoundError, "open", Application.StartupPath & "\ncells.chm", "", "", 1)
+        MapInfoWindow = CInt(Val(Form1.mi.Eval("SystemInfo(" & MenuConst.SYS_INFO_MAPINFOWND.ToString & ")")))
+        Form1.ShellExecute(MapInfoWindow, "open", Application.StartupPath & "\ncells.chm", "", "", 1)
     End Sub
     Sub exitTool(ByVal CommandInfo As String)
         Form1.ExitTheTool(False)
